@@ -325,6 +325,11 @@ Partial Class LC_LCAmendment
 
     End Sub
 
+    Protected Sub uxLCApplicationGrid_PageIndexChanging(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewPageEventArgs) Handles uxLCApplicationGrid.PageIndexChanging
+        uxLCApplicationGrid.PageIndex = e.NewPageIndex
+        LoadSearchView()
+    End Sub
+
     Protected Sub uxPass_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles uxPass.Click
 
     End Sub
