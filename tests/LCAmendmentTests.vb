@@ -219,7 +219,7 @@ Public Class LCAmendmentTests
         File.WriteAllText(Path.Combine(folder, "page.html"), html)
         Dim chromium As New ProcessStartInfo("chromium", "--headless --no-sandbox --disable-gpu --disable-quic --no-first-run --disable-background-networking " &
             "--disable-component-update --disable-sync --user-data-dir=" & folder & " --dump-dom file://" & folder & "/page.html") With {
-            .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+            .UseShellExecute = False, .RedirectStandardOutput = True}
         Dim dom As String
         Using run As Process = Process.Start(chromium)
             dom = run.StandardOutput.ReadToEnd()
