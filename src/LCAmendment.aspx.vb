@@ -331,6 +331,15 @@ Partial Class LC_LCAmendment
     End Sub
 
     Protected Sub uxPass_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles uxPass.Click
+        Try
+            Dim objClient As New MelleLio.WsHelpDesk.Proxy.RequestClient
+            objClient.PassLCAmendment(CInt(uxSystemID.Text), Request("selectid"), Pelravia.Bank.SessionHelper.SelectedAccountOrgElementId)
+
+            MessageBox.Show("Record authorized successfully.")
+            Clear()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
 
     End Sub
 

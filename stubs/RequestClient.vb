@@ -84,6 +84,13 @@ Namespace MelleLio.WsHelpDesk.Proxy
                     {"@Application", lcApplicationId, "@Id", lcAmendmentId, "@Org", orgElementId})
         End Sub
 
+        ''' <summary>Authorizes the amendment: its new expiry date and new amount, where it holds them, take effect on its LC application.</summary>
+        Public Sub PassLCAmendment(ByVal lcApplicationId As Integer, ByVal lcAmendmentId As Integer, ByVal orgElementId As Integer)
+            Execute("UPDATE LCApplication SET LCExpiryDate = coalesce(m.NewLCExpiryDate, LCExpiryDate), Amount = coalesce(m.NewLCAmount, Amount) " &
+                    "FROM LCAmendment m WHERE m.LCApplicationId = LCApplication.LCApplicationId AND LCApplication.LCApplicationId = @Application " &
+                    "AND m.LCAmendmentId = @Id AND m.OrgElementId = @Org", {"@Application", lcApplicationId, "@Id", lcAmendmentId, "@Org", orgElementId})
+        End Sub
+
         ''' <summary>The service answers Nothing where no record has the id.</summary>
         Private Shared Function SingleRow(ByVal ds As DataSet) As DataSet
             Return If(ds.Tables(0).Rows.Count = 0, Nothing, ds)

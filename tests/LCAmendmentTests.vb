@@ -166,9 +166,12 @@ Public Class LCAmendmentTests
     End Sub
 
     <Fact>
-    Public Sub Job10_AuthorizeModeOpensOnSearchAndShowsAuthorize()
-        Dim id As Integer = SaveAmendment()
-        Dim b As Browser = New Browser().Get("LCAmendment.aspx?Source=pass&MenuCaption=Authorize")
+    Public Sub Job10_AuthorizeModeOpensOnSearchAndAuthorizeAppliesTheAmendment()
+        ' An amendment of LC application 3, so that authorizing it leaves LC application 1, which the other tests amend, as it is.
+        Dim b As Browser = Pick(3).Click("uxSave", ValidAmendment.Concat({"uxIncrementLCAmount", "", "uxDecreaseLCAmount", "250.50", "uxNewLCAmount", "40000.00"}).ToArray())
+        Assert.Equal({"Record Saved Successfully."}, b.Alerts())
+        Dim id As Integer = b.AmendmentIds().Max()
+        b = New Browser().Get("LCAmendment.aspx?Source=pass&MenuCaption=Authorize")
         Assert.Matches("selectid=\d+&Source=pass&MenuCaption=Authorize", b.Html)
         Assert.Null(b.Input("uxBack"))
         Assert.Null(b.Input("uxSave"))
@@ -180,7 +183,13 @@ Public Class LCAmendmentTests
         For Each enabled As String In {"uxReferenceNo", "uxCurrencyCode", "uxOriginalLCAmount"}
             Assert.DoesNotContain("disabled", b.Input(enabled))
         Next
-        Assert.Equal("LC/IMP/2026/001", b.Value("uxReferenceNo"))
+        Assert.Equal("LC/IMP/2026/003", b.Value("uxReferenceNo"))
+        b.Click("uxPass")
+        Assert.Equal({"Record authorized successfully."}, b.Alerts())
+        Assert.Null(b.Input("uxPass"))
+        b = New Browser().Get("LCAmendment.aspx?MenuCaption=LC%20Amendment")
+        Assert.Matches(">LC/IMP/2026/003<(?:(?!</tr>)[\s\S])*>40000\.00<(?:(?!</tr>)[\s\S])*>30/09/2027<", b.Html)
+        Assert.Matches(">LC/IMP/2026/002<(?:(?!</tr>)[\s\S])*>1800000\.00<(?:(?!</tr>)[\s\S])*>15/03/2027<", b.Html)
     End Sub
 
     <Fact>
