@@ -290,7 +290,7 @@ Partial Class LC_LCAmendment
 
     Protected Sub uxDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles uxDelete.Click
         Dim value As Boolean
-        Dim db As Database = New Pelravia.Practices.EnterpriseLibrary.Data.Database(ConfigManager.ConnectionStringName)
+        Dim db As Database = New Pelravia.Practices.EnterpriseLibrary.Data.Database(Pelravia.Bank.SessionHelper.BranchConnectionStringName)
         Using connection As DbConnection = db.CreateConnection
             connection.Open()
             Dim transaction As DbTransaction = connection.BeginTransaction()

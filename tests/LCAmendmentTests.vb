@@ -11,6 +11,12 @@ Public Class LCAmendmentTests
         "uxNewExpiryDate$uxDate", "30/09/2027", "uxAmendmentDate$uxDate", "20/12/2026", "uxLastShipmentDate$uxDate", "15/09/2027",
         "uxIncrementLCAmount", "500", "uxNewLCAmount", "25500.00", "uxShipmentFrom", "Shenzhen", "uxDescription", "First amendment"}
 
+    Private ReadOnly _site As Site
+
+    Public Sub New(ByVal site As Site)
+        _site = site
+    End Sub
+
     Private Shared Function Pick(ByVal lcApplicationId As Integer) As Browser
         Return New Browser().Get("LCAmendment.aspx?id=" & lcApplicationId & "&Lid=" & lcApplicationId)
     End Function
@@ -267,6 +273,16 @@ Public Class LCAmendmentTests
         Dim b As Browser = OpenAmendment(id).Click("uxUpdate", "uxLastShipmentDate$uxDate", "01/10/2027")
         Assert.Equal({"ShipmentDate Date should be less than New Expiry Date."}, b.Alerts())
         Assert.Equal("15/09/2027", OpenAmendment(id).Value("uxLastShipmentDate$uxDate"))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteWorksAfterTheSiteRestarts()
+        Dim id As Integer = SaveAmendment()
+        Dim b As Browser = OpenAmendment(id)
+        _site.Restart()
+        b.Click("uxDelete")
+        Assert.Equal({"Record deleted successfully."}, b.Alerts())
+        Assert.DoesNotContain(id, b.AmendmentIds())
     End Sub
 
     <Fact>

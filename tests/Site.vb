@@ -29,6 +29,12 @@ Public Class Site
         Loop
     End Sub
 
+    ''' <summary>Restarts the site's application, as a changed web.config does; what it kept in memory is gone.</summary>
+    Public Sub Restart()
+        File.SetLastWriteTime(Path.Combine(_root, "web.config"), Date.Now)
+        Threading.Thread.Sleep(2000)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Process.Start("kill", "-TERM " & _server.Id).WaitForExit()
         _server.WaitForExit(20000)
