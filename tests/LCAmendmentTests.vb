@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-''' <summary>The jobs of the LC Amendment screen, one test each, then the rules they rest on; all against the served site.</summary>
+''' <summary>What staff do on the LC Amendment screen, then the rules it rests on; all against the served site.</summary>
 Public Class LCAmendmentTests
     Implements IClassFixture(Of Site)
 
@@ -33,7 +33,7 @@ Public Class LCAmendmentTests
     End Function
 
     <Fact>
-    Public Sub Job01_OpenListsTheAccountsOngoingImportApplications()
+    Public Sub OpenListsTheAccountsOngoingImportApplications()
         Dim b As Browser = New Browser().Get("LCAmendment.aspx?MenuCaption=LC%20Amendment")
         Assert.Matches("<title>\s*LC Amendment\s*</title>", b.Html)
         Assert.Contains("checked", b.Input("uxLC"))
@@ -54,7 +54,7 @@ Public Class LCAmendmentTests
     End Sub
 
     <Fact>
-    Public Sub Job02_PickFillsTheApplicationAndEnablesSave()
+    Public Sub PickFillsTheApplicationAndEnablesSave()
         Dim b As Browser = Pick(2)
         Assert.Equal("2", b.Value("uxSystemID"))
         Assert.Equal("LC/IMP/2026/002", b.Value("uxReferenceNo"))
@@ -67,7 +67,7 @@ Public Class LCAmendmentTests
     End Sub
 
     <Fact>
-    Public Sub Job03_SaveStoresTheAmendmentAndClearsTheForm()
+    Public Sub SaveStoresTheAmendmentAndClearsTheForm()
         Dim b As Browser = Pick(1)
         Dim before As Integer = b.AmendmentIds().Count
         b = Pick(1).Click("uxSave", ValidAmendment)
@@ -79,7 +79,7 @@ Public Class LCAmendmentTests
     End Sub
 
     <Fact>
-    Public Sub Job04_SearchListsTheAmendmentsAndPagesPastTen()
+    Public Sub SearchListsTheAmendmentsAndPagesPastTen()
         For i As Integer = 1 To 11
             SaveAmendment("uxNewLCAmount", "25" & i.ToString("000") & ".50")
         Next
@@ -101,7 +101,7 @@ Public Class LCAmendmentTests
     End Sub
 
     <Fact>
-    Public Sub Job05_OpenSavedAmendmentFillsEveryField()
+    Public Sub OpenSavedAmendmentFillsEveryField()
         Dim id As Integer = SaveAmendment("uxDecreaseLCAmount", "100", "uxNewLCAmount", "25400.00", "uxNewAdditionalAmount", "300",
                                           "uxShipmentTo", "Felixstowe", "uxNewShipmentPeriod", "30", "uxNewPlaceofLoading", "Yantian",
                                           "uxNewPlaceofDischarge", "Felixstowe", "uxPrincipleAccountNo", "001-234567", "uxFeeAccountNo", "001-765432",
@@ -128,7 +128,7 @@ Public Class LCAmendmentTests
     End Sub
 
     <Fact>
-    Public Sub Job06_UpdateChangesTheAmendment()
+    Public Sub UpdateChangesTheAmendment()
         Dim id As Integer = SaveAmendment()
         Dim b As Browser = OpenAmendment(id).Click("uxUpdate", "uxIncrementLCAmount", "750", "uxNewLCAmount", "25750.00")
         Assert.Equal({"Record updated Successfully."}, b.Alerts())
@@ -138,7 +138,7 @@ Public Class LCAmendmentTests
     End Sub
 
     <Fact>
-    Public Sub Job07_DeleteAsksFirstThenRemovesTheAmendment()
+    Public Sub DeleteAsksFirstThenRemovesTheAmendment()
         Dim id As Integer = SaveAmendment()
         Dim b As Browser = OpenAmendment(id)
         Assert.Contains("onclick=""return confirm(", b.Input("uxDelete"))
@@ -148,7 +148,7 @@ Public Class LCAmendmentTests
     End Sub
 
     <Fact>
-    Public Sub Job08_CancelClearsTheForm()
+    Public Sub CancelClearsTheForm()
         Dim b As Browser = Pick(1).Click("uxCancel", "uxNewExpiryDate$uxDate", "30/09/2027", "uxIncrementLCAmount", "500")
         Assert.Equal("", b.Value("uxSystemID"))
         Assert.Equal("", b.Value("uxReferenceNo"))
@@ -158,7 +158,7 @@ Public Class LCAmendmentTests
     End Sub
 
     <Fact>
-    Public Sub Job09_BackReturnsToTheMainView()
+    Public Sub BackReturnsToTheMainView()
         Dim b As Browser = New Browser().Get("LCAmendment.aspx").Click("uxSearch")
         Assert.Null(b.Input("uxSave"))
         Assert.Contains("disabled", b.Input("uxSG"))
@@ -172,7 +172,7 @@ Public Class LCAmendmentTests
     End Sub
 
     <Fact>
-    Public Sub Job10_AuthorizeModeOpensOnSearchAndAuthorizeAppliesTheAmendment()
+    Public Sub AuthorizeModeOpensOnSearchAndAuthorizeAppliesTheAmendment()
         ' An amendment of LC application 3, so that authorizing it leaves LC application 1, which the other tests amend, as it is.
         Dim b As Browser = Pick(3).Click("uxSave", ValidAmendment.Concat({"uxIncrementLCAmount", "", "uxDecreaseLCAmount", "250.50", "uxNewLCAmount", "40000.00"}).ToArray())
         Assert.Equal({"Record Saved Successfully."}, b.Alerts())
@@ -199,7 +199,7 @@ Public Class LCAmendmentTests
     End Sub
 
     <Fact>
-    Public Sub Job11_ShipmentPeriodSetsTheLastShipmentDate()
+    Public Sub ShipmentPeriodSetsTheLastShipmentDate()
         Dim b As Browser = Pick(1).Raise("uxNewShipmentPeriod", "", "uxNewShipmentPeriod", "45")
         Assert.Equal(Date.Now.AddDays(45).ToString("dd-MMM-yyyy", New Globalization.CultureInfo("en-GB")), b.Value("uxLastShipmentDate$uxDate"))
         Assert.Empty(b.Alerts())
@@ -208,13 +208,13 @@ Public Class LCAmendmentTests
     <Theory>
     <InlineData("uxSG", "/SG/SGAmendment.aspx")>
     <InlineData("uxBG", "/BG/BGAmendment.aspx")>
-    Public Sub Job12_SwitchingProductRedirects(ByVal product As String, ByVal page As String)
+    Public Sub SwitchingProductRedirects(ByVal product As String, ByVal page As String)
         Dim b As Browser = New Browser().Get("LCAmendment.aspx").Raise(product, "", "Product", product)
         Assert.StartsWith(page, b.Location)
     End Sub
 
     <Fact>
-    Public Sub Job13_TheBrowserCalculatesMasksAndSummarisesRequiredDates()
+    Public Sub TheBrowserCalculatesMasksAndSummarisesRequiredDates()
         Dim html As String = Pick(1).Html.Replace("<head>", "<head><base href=""" & Site.Url & """>").Replace("</body>", "<script>" & vbCrLf &
             "window.onload = function () {" & vbCrLf &
             "  function $(id) { return document.getElementById('ctl00_CPH_HelpDesk_' + id); }" & vbCrLf &

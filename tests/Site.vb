@@ -15,7 +15,7 @@ Public Class Site
         Process.Start("cp", "-r """ & Path.Combine(Repository, "src") & """ """ & _root & """").WaitForExit()
         If Directory.Exists(Path.Combine(_root, "App_Data")) Then Directory.Delete(Path.Combine(_root, "App_Data"), True)
         Dim start As New ProcessStartInfo("bash", """" & Path.Combine(Repository, "start.sh") & """") With {.UseShellExecute = False}
-        start.EnvironmentVariables("PORT") = "18080"
+        start.EnvironmentVariables("PORT") = New Uri(Url).Port.ToString()
         start.EnvironmentVariables("SITE_ROOT") = _root
         _server = Process.Start(start)
         Dim deadline As Date = Date.Now.AddMinutes(3)
