@@ -387,10 +387,8 @@ Namespace ASP
 
         <System.Diagnostics.DebuggerNonUserCode()> _
         Private Sub __BuildControl__control2(ByVal __ctrl As ListItemCollection)
-            Dim permitted As ListItem = Me.__BuildControl__control3()
-            __ctrl.Add(permitted)
-            Dim notPermitted As ListItem = Me.__BuildControl__control4()
-            __ctrl.Add(notPermitted)
+            __ctrl.Add(Me.__BuildControl__control3())
+            __ctrl.Add(Me.__BuildControl__control4())
         End Sub
 
         <System.Diagnostics.DebuggerNonUserCode()> _
@@ -423,10 +421,8 @@ Namespace ASP
 
         <System.Diagnostics.DebuggerNonUserCode()> _
         Private Sub __BuildControl__control5(ByVal __ctrl As ListItemCollection)
-            Dim permitted As ListItem = Me.__BuildControl__control6()
-            __ctrl.Add(permitted)
-            Dim notPermitted As ListItem = Me.__BuildControl__control7()
-            __ctrl.Add(notPermitted)
+            __ctrl.Add(Me.__BuildControl__control6())
+            __ctrl.Add(Me.__BuildControl__control7())
         End Sub
 
         <System.Diagnostics.DebuggerNonUserCode()> _
@@ -675,9 +671,7 @@ Namespace ASP
         End Function
 
         Public Sub __DataBind__control11(ByVal sender As Object, ByVal e As System.EventArgs)
-            Dim dataItemContainer As IDataItemContainer
             Dim target As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            dataItemContainer = CType(target.BindingContainer, IDataItemContainer)
             ' Eval reads the current grid row's data item during binding. A row whose item lacks
             ' LCAmendmentId or LCApplicationId throws here.
             target.SetDataBoundString(0, System.Convert.ToString(Me.Eval("LCAmendmentId"), CultureInfo.CurrentCulture))
@@ -691,9 +685,8 @@ Namespace ASP
 
         <System.Diagnostics.DebuggerNonUserCode()> _
         Private Sub __BuildControl__control10(ByVal __ctrl As Control)
-            Dim literal As DataBoundLiteralControl = Me.__BuildControl__control11()
             Dim parser As IParserAccessor = __ctrl
-            parser.AddParsedSubObject(literal)
+            parser.AddParsedSubObject(Me.__BuildControl__control11())
         End Sub
 
         <System.Diagnostics.DebuggerNonUserCode()> _
@@ -818,20 +811,13 @@ Namespace ASP
 
         <System.Diagnostics.DebuggerNonUserCode()> _
         Private Sub __BuildControl__control8(ByVal __ctrl As DataControlFieldCollection)
-            Dim selectField As TemplateField = Me.__BuildControl__control9()
-            __ctrl.Add(selectField)
-            Dim applicationField As BoundField = Me.__BuildControl__control14()
-            __ctrl.Add(applicationField)
-            Dim referenceField As BoundField = Me.__BuildControl__control16()
-            __ctrl.Add(referenceField)
-            Dim applicantField As BoundField = Me.__BuildControl__control18()
-            __ctrl.Add(applicantField)
-            Dim beneficiaryField As BoundField = Me.__BuildControl__control20()
-            __ctrl.Add(beneficiaryField)
-            Dim amountField As BoundField = Me.__BuildControl__control22()
-            __ctrl.Add(amountField)
-            Dim expiryField As BoundField = Me.__BuildControl__control24()
-            __ctrl.Add(expiryField)
+            __ctrl.Add(Me.__BuildControl__control9())
+            __ctrl.Add(Me.__BuildControl__control14())
+            __ctrl.Add(Me.__BuildControl__control16())
+            __ctrl.Add(Me.__BuildControl__control18())
+            __ctrl.Add(Me.__BuildControl__control20())
+            __ctrl.Add(Me.__BuildControl__control22())
+            __ctrl.Add(Me.__BuildControl__control24())
         End Sub
 
         <System.Diagnostics.DebuggerNonUserCode()> _
@@ -903,9 +889,8 @@ Namespace ASP
         ''' </summary>
         <System.Diagnostics.DebuggerNonUserCode()> _
         Private Sub __BuildControlContent1(ByVal __ctrl As Control)
-            Dim letterOfCredit As RadioButton = Me.__BuildControluxLC()
             Dim parser As IParserAccessor = __ctrl
-            parser.AddParsedSubObject(letterOfCredit)
+            parser.AddParsedSubObject(Me.__BuildControluxLC())
             parser.AddParsedSubObject(Me.__BuildControluxSG())
             parser.AddParsedSubObject(Me.__BuildControluxBG())
             parser.AddParsedSubObject(Me.__BuildControluxValidationSummary())
