@@ -133,7 +133,7 @@ Partial Class LC_LCAmendment
 
         Me.Master.Page.Title = HttpUtility.HtmlEncode(Request("MenuCaption"))
         If (Not String.IsNullOrEmpty(Request("Source"))) Then
-            _menuSource = Request("Source").ToString.ToLower
+            _menuSource = Request("Source").ToLower
         End If
     End Sub
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -171,7 +171,6 @@ Partial Class LC_LCAmendment
 
     Protected Sub uxSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles uxSave.Click
         Dim cnt As Integer = 0
-        Dim value As Boolean
         Dim options As AdDataAccessOptions = New AdDataAccessOptions
         Dim parameters As Dictionary(Of String, Object) = New Dictionary(Of String, Object)
         Dim db As Database = New Pelravia.Practices.EnterpriseLibrary.Data.Database(Pelravia.Bank.SessionHelper.BranchConnectionStringName)
@@ -188,7 +187,7 @@ Partial Class LC_LCAmendment
                 If CheckValidation() Then
                     Exit Sub
                 End If
-                If Not (Convert.ToString(uxNewExpiryDate.Text).Equals(String.Empty)) And Not (Convert.ToString(uxLCExpiryDateNew.Text).Equals(String.Empty)) Then
+                If Not uxNewExpiryDate.Text.Equals(String.Empty) And Not uxLCExpiryDateNew.Text.Equals(String.Empty) Then
                     Dim res As Integer = Date.Compare(Convert.ToDateTime(uxNewExpiryDate.Text), Convert.ToDateTime(uxLCExpiryDateNew.Text))
                     If res < 0 Then
                         MessageBox.Show("New Expiry Date should be greater than the LC Expiry Date.")
@@ -196,7 +195,7 @@ Partial Class LC_LCAmendment
                         Exit Sub
                     End If
                 End If
-                If Not (Convert.ToString(uxAmendmentDate.Text).Equals(String.Empty)) And Not (Convert.ToString(uxIssueDate.Text).Equals(String.Empty)) Then
+                If Not uxAmendmentDate.Text.Equals(String.Empty) And Not uxIssueDate.Text.Equals(String.Empty) Then
                     Dim res As Integer = Date.Compare(Convert.ToDateTime(uxAmendmentDate.Text), Convert.ToDateTime(uxIssueDate.Text))
                     If res < 0 Then
                         MessageBox.Show("Amendment Date should be greater than the Issue Date.")
@@ -233,7 +232,6 @@ Partial Class LC_LCAmendment
     End Sub
 
     Protected Sub uxUpdate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles uxUpdate.Click
-        Dim value As Boolean
         Dim options As AdDataAccessOptions = New AdDataAccessOptions
         Dim parameters As Dictionary(Of String, Object) = New Dictionary(Of String, Object)
 
@@ -246,7 +244,7 @@ Partial Class LC_LCAmendment
                 If CheckValidation() Then
                     Exit Sub
                 End If
-                If Not (Convert.ToString(uxNewExpiryDate.Text).Equals(String.Empty)) And Not (Convert.ToString(uxLCExpiryDateNew.Text).Equals(String.Empty)) Then
+                If Not uxNewExpiryDate.Text.Equals(String.Empty) And Not uxLCExpiryDateNew.Text.Equals(String.Empty) Then
                     Dim res As Integer = Date.Compare(Convert.ToDateTime(uxNewExpiryDate.Text), Convert.ToDateTime(uxLCExpiryDateNew.Text))
                     If res < 0 Then
                         MessageBox.Show("New Expiry Date should be greater than the LC Expiry Date.")
@@ -254,7 +252,7 @@ Partial Class LC_LCAmendment
                         Exit Sub
                     End If
                 End If
-                If Not (Convert.ToString(uxAmendmentDate.Text).Equals(String.Empty)) And Not (Convert.ToString(uxIssueDate.Text).Equals(String.Empty)) Then
+                If Not uxAmendmentDate.Text.Equals(String.Empty) And Not uxIssueDate.Text.Equals(String.Empty) Then
                     Dim res As Integer = Date.Compare(Convert.ToDateTime(uxAmendmentDate.Text), Convert.ToDateTime(uxIssueDate.Text))
                     If res < 0 Then
                         MessageBox.Show("Amendment Date should be greater than the Issue Date.")
@@ -289,7 +287,6 @@ Partial Class LC_LCAmendment
     End Sub
 
     Protected Sub uxDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles uxDelete.Click
-        Dim value As Boolean
         Dim db As Database = New Pelravia.Practices.EnterpriseLibrary.Data.Database(Pelravia.Bank.SessionHelper.BranchConnectionStringName)
         Using connection As DbConnection = db.CreateConnection
             connection.Open()
@@ -625,7 +622,7 @@ Partial Class LC_LCAmendment
     Private Function CheckValidation() As Boolean
         Dim value As Boolean = False
         Try
-            If Not (Convert.ToString(uxNewExpiryDate.Text).Equals(String.Empty)) And Not (Convert.ToString(uxAmendmentDate.Text).Equals(String.Empty)) Then
+            If Not uxNewExpiryDate.Text.Equals(String.Empty) And Not uxAmendmentDate.Text.Equals(String.Empty) Then
                 Dim result As Integer = Date.Compare(Convert.ToDateTime(uxNewExpiryDate.Text), Convert.ToDateTime(uxAmendmentDate.Text))
                 If result < 0 Then
                     MessageBox.Show("Amendment Date should be less than New Expiry Date.")
@@ -634,7 +631,7 @@ Partial Class LC_LCAmendment
                     Return value
                 End If
             End If
-            If Not (Convert.ToString(uxNewExpiryDate.Text).Equals(String.Empty)) And Not (Convert.ToString(uxLastShipmentDate.Text).Equals(String.Empty)) Then
+            If Not uxNewExpiryDate.Text.Equals(String.Empty) And Not uxLastShipmentDate.Text.Equals(String.Empty) Then
                 Dim result As Integer = Date.Compare(Convert.ToDateTime(uxNewExpiryDate.Text), Convert.ToDateTime(uxLastShipmentDate.Text))
                 If result < 0 Then
                     MessageBox.Show("ShipmentDate Date should be less than New Expiry Date.")
@@ -643,7 +640,7 @@ Partial Class LC_LCAmendment
                     Return value
                 End If
             End If
-            If Not (Convert.ToString(uxNewLCAmount.Text).Equals(String.Empty)) And Not (Convert.ToString(uxNewAdditionalAmount.Text).Equals(String.Empty)) Then
+            If Not uxNewLCAmount.Text.Equals(String.Empty) And Not uxNewAdditionalAmount.Text.Equals(String.Empty) Then
                 If Convert.ToDouble(uxNewLCAmount.Text) < Convert.ToDouble(uxNewAdditionalAmount.Text) Then
                     MessageBox.Show("New Additional Amount should be less than  New LC Amount.")
                     uxNewAdditionalAmount.Focus()
