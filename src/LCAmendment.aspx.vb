@@ -363,14 +363,14 @@ Partial Class LC_LCAmendment
         uxLCApplicationMV.SetActiveView(uxSearchView)
         DisableMenuRadio()
         Session.Remove("searchbox")
-        Dim dr As DataSet
+        Dim ds As DataSet
         Dim options As AdDataAccessOptions = New AdDataAccessOptions
         Dim parameters As Dictionary(Of String, Object) = New Dictionary(Of String, Object)
 
         Try
             Dim objClient As New MelleLio.WsHelpDesk.Proxy.RequestClient
-            dr = objClient.GetLCAmendment(Session("HelpDesk_AccountId"), Pelravia.Bank.SessionHelper.SelectedAccountOrgElementId)
-            uxLCApplicationGrid.DataSource = dr
+            ds = objClient.GetLCAmendment(Session("HelpDesk_AccountId"), Pelravia.Bank.SessionHelper.SelectedAccountOrgElementId)
+            uxLCApplicationGrid.DataSource = ds
             uxLCApplicationGrid.DataBind()
 
         Catch ex As Exception
@@ -568,41 +568,41 @@ Partial Class LC_LCAmendment
         Try
             uxSystemID.Text = Request("id")
             Dim objClient As New MelleLio.WsHelpDesk.Proxy.RequestClient
-            Dim dr As DataSet = objClient.Load_ByGrid(Request("id"), Pelravia.Bank.SessionHelper.SelectedAccountOrgElementId)
-            If dr IsNot Nothing Then
+            Dim ds As DataSet = objClient.Load_ByGrid(Request("id"), Pelravia.Bank.SessionHelper.SelectedAccountOrgElementId)
+            If ds IsNot Nothing Then
                 uxSave.Enabled = True
-                If Not String.IsNullOrEmpty(dr.Tables(0).Rows(0).Item("LCReferenceNo").ToString()) Then
-                    uxReferenceNo.Text = dr.Tables(0).Rows(0).Item("LCReferenceNo")
+                If Not String.IsNullOrEmpty(ds.Tables(0).Rows(0).Item("LCReferenceNo").ToString()) Then
+                    uxReferenceNo.Text = ds.Tables(0).Rows(0).Item("LCReferenceNo")
                 Else
                     uxReferenceNo.Text = String.Empty
                 End If
-                If Not String.IsNullOrEmpty(dr.Tables(0).Rows(0).Item("LCExpiryDate").ToString()) Then
-                    uxLCExpiryDateNew.Text = dr.Tables(0).Rows(0).Item("LCExpiryDate")
+                If Not String.IsNullOrEmpty(ds.Tables(0).Rows(0).Item("LCExpiryDate").ToString()) Then
+                    uxLCExpiryDateNew.Text = ds.Tables(0).Rows(0).Item("LCExpiryDate")
                 Else
                     uxLCExpiryDateNew.Text = String.Empty
                 End If
-                If Not String.IsNullOrEmpty(dr.Tables(0).Rows(0).Item("CurrencyCode").ToString()) Then
-                    uxCurrencyCode.Text = dr.Tables(0).Rows(0).Item("CurrencyCode")
+                If Not String.IsNullOrEmpty(ds.Tables(0).Rows(0).Item("CurrencyCode").ToString()) Then
+                    uxCurrencyCode.Text = ds.Tables(0).Rows(0).Item("CurrencyCode")
                 Else
                     uxCurrencyCode.Text = String.Empty
                 End If
-                If Not String.IsNullOrEmpty(dr.Tables(0).Rows(0).Item("LCDate").ToString()) Then
-                    uxIssueDate.Text = dr.Tables(0).Rows(0).Item("LCDate")
+                If Not String.IsNullOrEmpty(ds.Tables(0).Rows(0).Item("LCDate").ToString()) Then
+                    uxIssueDate.Text = ds.Tables(0).Rows(0).Item("LCDate")
                 Else
                     uxIssueDate.Text = String.Empty
                 End If
-                If Not String.IsNullOrEmpty(dr.Tables(0).Rows(0).Item("Amount").ToString()) Then
-                    uxOriginalLCAmount.Text = Convert.ToDecimal(dr.Tables(0).Rows(0).Item("Amount")).ToString("#0.00")
+                If Not String.IsNullOrEmpty(ds.Tables(0).Rows(0).Item("Amount").ToString()) Then
+                    uxOriginalLCAmount.Text = Convert.ToDecimal(ds.Tables(0).Rows(0).Item("Amount")).ToString("#0.00")
                 Else
                     uxOriginalLCAmount.Text = String.Empty
                 End If
-                If Not String.IsNullOrEmpty(dr.Tables(0).Rows(0).Item("Amount").ToString()) Then
-                    uxNewLCAmount.Text = Convert.ToDecimal(dr.Tables(0).Rows(0).Item("Amount")).ToString("#0.00")
+                If Not String.IsNullOrEmpty(ds.Tables(0).Rows(0).Item("Amount").ToString()) Then
+                    uxNewLCAmount.Text = Convert.ToDecimal(ds.Tables(0).Rows(0).Item("Amount")).ToString("#0.00")
                 Else
                     uxNewLCAmount.Text = String.Empty
                 End If
-                If Not String.IsNullOrEmpty(dr.Tables(0).Rows(0).Item("LCDate").ToString()) Then
-                    uxIssueDate.Text = dr.Tables(0).Rows(0).Item("LCDate")
+                If Not String.IsNullOrEmpty(ds.Tables(0).Rows(0).Item("LCDate").ToString()) Then
+                    uxIssueDate.Text = ds.Tables(0).Rows(0).Item("LCDate")
                 Else
                     uxIssueDate.Text = String.Empty
                 End If
@@ -654,7 +654,7 @@ Partial Class LC_LCAmendment
         Return value
     End Function
 
-#Region "Property to be Used in SP."
+#Region "Product Menu Methods..."
 
     Protected Sub uxLC_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles uxLC.CheckedChanged
         Response.Redirect("~/LCAmendment.aspx?")

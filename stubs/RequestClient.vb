@@ -30,7 +30,7 @@ Namespace MelleLio.WsHelpDesk.Proxy
         End Function
 
         ''' <summary>Inserts a new amendment of LC application lcApplicationId when lcAmendmentId is 0, else updates that amendment.</summary>
-        Public Sub SaveLCAmendment(ByVal lcAmendmentId As Integer, ByVal lcApplicationId As Integer, ByVal lid As Integer,
+        Public Sub SaveLCAmendment(ByVal lcAmendmentId As Integer, ByVal lcApplicationId As Integer, ByVal lcApplicationNo As Integer,
                                    ByVal lcExpiryDate As String, ByVal newLCExpiryDate As String, ByVal lcAmendmentDate As String,
                                    ByVal originalLCAmount As String, ByVal increaseLCAmount As String, ByVal decreaseLCAmount As String,
                                    ByVal newLCAmount As String, ByVal newAdditionalAmount As String, ByVal shipmentFrom As String,
